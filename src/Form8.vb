@@ -380,6 +380,8 @@ Partial Public Class Form8
 							Next
 							Row.Cells(TotalNumColumn).Value = "ﾕｰｻﾞｰ定義"
 							Row.Cells(TotalNumColumn + 1).Value = PathNames
+							' Apply reads the table row back from the tag.
+							Row.Tag = FileNum
 							DataGridView1.Rows.AddRange({Row})
 						Next
 					End If
@@ -471,7 +473,7 @@ Partial Public Class Form8
 					swConfigMgr = Document.ConfigurationManager '追加
 
 					' First look for the configuration name for this row (table annotaiton row).
-					rowComponents = swSelectedBOMTableAnno.GetComponents(CInt(RowNum))
+					rowComponents = swSelectedBOMTableAnno.GetComponents(CInt(DataGridView1.Rows(RowNum).Tag))
 
 					' The assumption is that all instances in the table row have the same configuration name,
 					' that is why the configuration name is taken from the first instance in the table row.
