@@ -11,7 +11,8 @@ Left=120
 Top=80
 IsBlank=true
 "
-	' A drawing file for the host, | standing for a tab: title on top, a row with two models.
+	' A drawing file for the host, | standing for a tab: title on top, a row with two models, blank cells,
+	' old values, and a model whose row references a configuration other than its active one (Std).
 	Friend Const Drawing As String = "Select|98
 TableType|2
 HeaderStyle|1
@@ -24,11 +25,12 @@ Row|B-6|ボルト|SCM435|黒染め
 Model|/m/B-6.SLDPRT|M6
 Model|/m/B-6L.SLDPRT|M6
 Row|N-6|ナット|S45C|
-Prop|/m/N-6.SLDPRT|Std|材質|S45C
+Prop|/m/N-6.SLDPRT|Std|材質|SS400
 Model|/m/N-6.SLDPRT|Big"
 
-	' The caption and text of each message box answered, in order.
+	' The caption and text of each message box answered, in order, and Setup.ini as the run left it.
 	Friend Messages As New List(Of String)
+	Friend IniAfter As String
 
 	Private ReadOnly Session As String = Path.Combine(Path.GetTempPath(), "SLDWORKS")
 
@@ -45,7 +47,7 @@ Model|/m/N-6.SLDPRT|Big"
 		Dim Report As String
 
 		If Ini Is Nothing Then File.Delete(IniFile) Else File.WriteAllText(IniFile, Ini)
-		File.Copy("/bin/sleep", Session, True)
+		If Not File.Exists(Session) Then File.Copy("/bin/sleep", Session)
 		For Count As Integer = 1 To Sessions
 			Fakes.Add(Diagnostics.Process.Start(Session, "600"))
 		Next
@@ -56,6 +58,7 @@ Model|/m/N-6.SLDPRT|Big"
 				Dim Newest As Form = Application.OpenForms.Cast(Of Form).LastOrDefault()
 				If Newest Is Nothing OrElse Busy OrElse Not Newest.Visible Then Return
 				If Ticks > 400 Then
+					If Failure Is Nothing Then Failure = New TimeoutException(Newest.Text & " stayed open")
 					Newest.Close()
 				ElseIf Pending.Count > 0 Then
 					Dim Act As Action(Of Form) = Pending.Dequeue()
@@ -89,9 +92,6 @@ Model|/m/N-6.SLDPRT|Big"
 		Return Report
 	End Function
 
-	' Setup.ini as the last run left it.
-	Friend IniAfter As String
-
 	' Answers the message box with the button of that text, noting its caption and text.
 	Friend Function Answer(ByVal ButtonText As String) As Action(Of Form)
 		Return Sub(Box)
@@ -99,6 +99,11 @@ Model|/m/N-6.SLDPRT|Big"
 				   Box.Controls.OfType(Of Button).First(Function(B) B.Text = ButtonText).PerformClick()
 			   End Sub
 	End Function
+
+	' A click on the grid's cell, as the grid raises it.
+	Friend Sub Click(ByVal Form As Form8, ByVal Column As Integer, ByVal Row As Integer)
+		GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Form.DataGridView1, {New DataGridViewCellEventArgs(Column, Row)})
+	End Sub
 
 	' A step on Form8.
 	Friend Function OnForm(ByVal Act As Action(Of Form8)) As Action(Of Form)
