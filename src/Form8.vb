@@ -426,6 +426,7 @@ Partial Public Class Form8
 
 		Dim mdlPath As String = Nothing
 		Dim Target As String = Nothing
+		Dim Failed As String = Nothing
 
 
 		'パスリストのデータ取得
@@ -466,89 +467,96 @@ Partial Public Class Form8
 				' with any row whose path is empty.
 				If Target = Nothing Then
 				Else
-					mdlPath = CStr(DataGridView1.Rows(RowNum).Cells(DataGridView1.ColumnCount - 2).Value)
+					Try
+						mdlPath = CStr(DataGridView1.Rows(RowNum).Cells(DataGridView1.ColumnCount - 2).Value)
 
-					Document = swApp.GetOpenDocumentByName(Target)
+						Document = swApp.GetOpenDocumentByName(Target)
 
-					swConfigMgr = Document.ConfigurationManager '追加
+						swConfigMgr = Document.ConfigurationManager '追加
 
-					' First look for the configuration name for this row (table annotaiton row).
-					rowComponents = swSelectedBOMTableAnno.GetComponents(CInt(DataGridView1.Rows(RowNum).Tag))
+						' First look for the configuration name for this row (table annotaiton row).
+						rowComponents = swSelectedBOMTableAnno.GetComponents(CInt(DataGridView1.Rows(RowNum).Tag))
 
-					' The assumption is that all instances in the table row have the same configuration name,
-					' that is why the configuration name is taken from the first instance in the table row.
-					If rowComponents IsNot Nothing AndAlso rowComponents.Length > 0 Then
-						swAssyComp = CType(rowComponents(0), Component2)
-						' The configuration comes from the first component in the row.
-						swConfig = Document.GetConfigurationByName(swAssyComp.ReferencedConfiguration)
-					Else
-						' Default to active configuration.
-						swConfig = swConfigMgr.ActiveConfiguration
-					End If
-
-					swCPM = swConfig.CustomPropertyManager '追加
-					CPMx = Document.Extension.CustomPropertyManager("")
-
-					' This literal must match the ComboBox1 item and the default written into each
-					' row. Any other text writes to the configuration's property manager.
-					If mdlPath = "ﾕｰｻﾞｰ定義" Then
-						If CheckBox2.Checked = True Then
-							' Stopping at ColumnCount - 3 leaves out the 出力先 and パス columns. Only
-							' table columns become properties, and each is named by its header
-							' text.
-							For ColumnNum As Integer = 0 To DataGridView1.ColumnCount - 3
-								' The checkboxes in row 0 decide which columns are written, for
-								' every model row.
-								If DataGridView1.Rows(0).Cells(ColumnNum).Value = True Then
-									' A result of -1 or 0 falls through to Set with the same name
-									' and value. Any other result leaves the property as Add2 left
-									' it.
-									ret = CPMx.Add2(HeaderText(ColumnNum), 30, BomPathData(ColumnNum))
-									If ret = -1 Or ret = 0 Then
-										ret = CPMx.Set(HeaderText(ColumnNum), BomPathData(ColumnNum))
-									End If
-								End If
-							Next
+						' The assumption is that all instances in the table row have the same configuration name,
+						' that is why the configuration name is taken from the first instance in the table row.
+						If rowComponents IsNot Nothing AndAlso rowComponents.Length > 0 Then
+							swAssyComp = CType(rowComponents(0), Component2)
+							' The configuration comes from the first component in the row.
+							swConfig = Document.GetConfigurationByName(swAssyComp.ReferencedConfiguration)
 						Else
-							For ColumnNum As Integer = 0 To DataGridView1.ColumnCount - 3
-								If DataGridView1.Rows(0).Cells(ColumnNum).Value = True Then
-									' When CheckBox2 is off, blank cells are skipped and the
-									' property keeps its old value.
-									If Not BomPathData(ColumnNum) = "" Then
+							' Default to active configuration.
+							swConfig = swConfigMgr.ActiveConfiguration
+						End If
+
+						swCPM = swConfig.CustomPropertyManager '追加
+						CPMx = Document.Extension.CustomPropertyManager("")
+
+						' This literal must match the ComboBox1 item and the default written into each
+						' row. Any other text writes to the configuration's property manager.
+						If mdlPath = "ﾕｰｻﾞｰ定義" Then
+							If CheckBox2.Checked = True Then
+								' Stopping at ColumnCount - 3 leaves out the 出力先 and パス columns. Only
+								' table columns become properties, and each is named by its header
+								' text.
+								For ColumnNum As Integer = 0 To DataGridView1.ColumnCount - 3
+									' The checkboxes in row 0 decide which columns are written, for
+									' every model row.
+									If DataGridView1.Rows(0).Cells(ColumnNum).Value = True Then
+										' A result of -1 or 0 falls through to Set with the same name
+										' and value. Any other result leaves the property as Add2 left
+										' it.
 										ret = CPMx.Add2(HeaderText(ColumnNum), 30, BomPathData(ColumnNum))
 										If ret = -1 Or ret = 0 Then
 											ret = CPMx.Set(HeaderText(ColumnNum), BomPathData(ColumnNum))
 										End If
 									End If
-								End If
-							Next
-						End If
-					Else
-						If CheckBox2.Checked = True Then
-							For ColumnNum As Integer = 0 To DataGridView1.ColumnCount - 3
-								If DataGridView1.Rows(0).Cells(ColumnNum).Value = True Then
-									ret = swCPM.Add2(HeaderText(ColumnNum), 30, BomPathData(ColumnNum))
-									If ret = -1 Or ret = 0 Then
-										ret = swCPM.Set(HeaderText(ColumnNum), BomPathData(ColumnNum))
+								Next
+							Else
+								For ColumnNum As Integer = 0 To DataGridView1.ColumnCount - 3
+									If DataGridView1.Rows(0).Cells(ColumnNum).Value = True Then
+										' When CheckBox2 is off, blank cells are skipped and the
+										' property keeps its old value.
+										If Not BomPathData(ColumnNum) = "" Then
+											ret = CPMx.Add2(HeaderText(ColumnNum), 30, BomPathData(ColumnNum))
+											If ret = -1 Or ret = 0 Then
+												ret = CPMx.Set(HeaderText(ColumnNum), BomPathData(ColumnNum))
+											End If
+										End If
 									End If
-								End If
-							Next
+								Next
+							End If
 						Else
-							For ColumnNum As Integer = 0 To DataGridView1.ColumnCount - 3
-								If DataGridView1.Rows(0).Cells(ColumnNum).Value = True Then
-									If Not BomPathData(ColumnNum) = "" Then
+							If CheckBox2.Checked = True Then
+								For ColumnNum As Integer = 0 To DataGridView1.ColumnCount - 3
+									If DataGridView1.Rows(0).Cells(ColumnNum).Value = True Then
 										ret = swCPM.Add2(HeaderText(ColumnNum), 30, BomPathData(ColumnNum))
 										If ret = -1 Or ret = 0 Then
 											ret = swCPM.Set(HeaderText(ColumnNum), BomPathData(ColumnNum))
 										End If
 									End If
-								End If
-							Next
+								Next
+							Else
+								For ColumnNum As Integer = 0 To DataGridView1.ColumnCount - 3
+									If DataGridView1.Rows(0).Cells(ColumnNum).Value = True Then
+										If Not BomPathData(ColumnNum) = "" Then
+											ret = swCPM.Add2(HeaderText(ColumnNum), 30, BomPathData(ColumnNum))
+											If ret = -1 Or ret = 0 Then
+												ret = swCPM.Set(HeaderText(ColumnNum), BomPathData(ColumnNum))
+											End If
+										End If
+									End If
+								Next
+							End If
 						End If
-					End If
 
-					' This only marks the document as changed. Nothing is saved to disk here.
-					Document.SetSaveFlag()
+						' This only marks the document as changed. Nothing is saved to disk here.
+						Document.SetSaveFlag()
+
+					Catch ex As Exception
+						' A model that is not open or cannot be written is named at the end, and the other
+						' rows go on.
+						Failed &= ControlChars.CrLf & Target
+					End Try
 
 				End If
 			Next
@@ -557,10 +565,10 @@ Partial Public Class Form8
 		End Try
 
 		MessageBox.Show(
-			"実行が完了しました。",
+			If(Failed = Nothing, "実行が完了しました。", "次のモデルにはプロパティを登録できませんでした。" & Failed),
 			"部品表プロパティ登録",
 			MessageBoxButtons.OK,
-			MessageBoxIcon.Information,
+			If(Failed = Nothing, MessageBoxIcon.Information, MessageBoxIcon.Warning),
 			MessageBoxDefaultButton.Button1,
 			MessageBoxOptions.DefaultDesktopOnly)
 

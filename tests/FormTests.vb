@@ -129,6 +129,14 @@ IsBlank={IsBlank}
 	End Sub
 
 	<Fact>
+	Public Sub ApplyGoesOnPastAModelThatIsNotOpenAndNamesIt()
+		Dim Report As String = Run(Drawing & vbLf & "Closed|/m/B-6.SLDPRT", 1, Ini, Answer("Yes"), OnForm(Sub(Form) Form.Button1.PerformClick()), Answer("Yes"), Answer("OK"))
+
+		Assert.Equal("部品表プロパティ登録:次のモデルにはプロパティを登録できませんでした。" & vbCrLf & "/m/B-6.SLDPRT", Messages(2))
+		Assert.Contains("Prop|/m/N-6.SLDPRT||品番|N-6".Replace("|", vbTab), Report)
+	End Sub
+
+	<Fact>
 	Public Sub ApplyAnsweredNoWritesNothing()
 		Dim Report As String = Run(Drawing, 1, Ini, Answer("Yes"), OnForm(Sub(Form) Form.Button1.PerformClick()), Answer("No"), Sub(Form) Form.Close())
 

@@ -7,6 +7,7 @@
 '   Row cell cell ...                   one table row, the title row where it stands
 '   Model path configuration            a model that the Row above lists, open with that configuration
 '   Prop path configuration name value  a property the model has already ("" configuration: the file's)
+'   Closed path                         a model that the table lists but that is not open
 Imports System.Reflection
 Imports System.Text
 Imports SolidWorks.Interop.sldworks
@@ -64,6 +65,8 @@ Public Module Host
 					Table.Components.Last().Add(New Component2 With {.PathName = Fields(1), .ReferencedConfiguration = Fields(2)})
 				Case "Prop"
 					OpenModel(App, Fields(1), Fields(2)).Extension.CustomPropertyManager(Fields(2)).Add2(Fields(3), 30, Fields(4))
+				Case "Closed"
+					App.Models.Remove(Fields(1))
 			End Select
 		Next
 		Return App
