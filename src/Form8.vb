@@ -160,7 +160,7 @@ Partial Public Class Form8
 		ComboBox1.SelectedIndex = 0
 
 		' A failure here leaves swModel Nothing. The next block then throws at its first use, and
-		' the form stays open with an empty grid.
+		' asks for the table as when nothing is selected.
 		Try
 			swApp = Ckit.swApplication
 			swModel = swApp.ActiveDoc
@@ -231,6 +231,15 @@ Partial Public Class Form8
 			Label2.Text = AnnoName
 
 		Catch ex As Exception
+			MessageBox.Show(
+			   "部品表を選択してからツールを実行して下さい",
+			   "部品表プロパティ登録ツール",
+			   MessageBoxButtons.OK,
+			   MessageBoxIcon.Information,
+			   MessageBoxDefaultButton.Button1,
+			   MessageBoxOptions.DefaultDesktopOnly)
+			Me.Close()
+			Exit Sub
 		End Try
 
 		Dim column As DataGridViewColumn
