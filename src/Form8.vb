@@ -269,7 +269,7 @@ Partial Public Class Form8
 
 		Dim Header As Integer = 0
 
-		Dim Numrow1 As Integer
+		Dim ColumnNum As Integer
 		TotalNumColumn = TableAnnotation.ColumnCount
 		TotalNumRow = TableAnnotation.RowCount
 
@@ -305,9 +305,9 @@ Partial Public Class Form8
 		Try
 			DataGridView1.Columns.Clear()
 
-			For Numrow1 = 0 To TotalNumColumn - 1
+			For ColumnNum = 0 To TotalNumColumn - 1
 				'モデル名の場合Trim
-				Dim strText As String = TableAnnotation.DisplayedText(Header, Numrow1)
+				Dim strText As String = TableAnnotation.DisplayedText(Header, ColumnNum)
 				'Taggedプロパティ設定の場合があるため不要文字を除去
 				Dim tagRegex As System.Text.RegularExpressions.Regex =
 				New System.Text.RegularExpressions.Regex("<FONT.*>")
@@ -358,15 +358,15 @@ Partial Public Class Form8
 				gridView.Rows.Add()
 				gridView.Rows(0).HeaderCell.Value = "checkbox"
 
-				Dim checkboxcolumn As DataGridViewCheckBoxCell
+				Dim checkboxcell As DataGridViewCheckBoxCell
 				Dim i As Integer
 
 				For i = 0 To TotalNumColumn - 1
 					''----- チェックボックス追加 -----''
-					checkboxcolumn = New DataGridViewCheckBoxCell()
+					checkboxcell = New DataGridViewCheckBoxCell()
 					' Every column starts checked.
-					checkboxcolumn.Value = True
-					gridView(i, 0) = checkboxcolumn
+					checkboxcell.Value = True
+					gridView(i, 0) = checkboxcell
 					gridView(i, 0).Style.Alignment = DataGridViewContentAlignment.MiddleCenter
 				Next i
 
@@ -468,18 +468,17 @@ Partial Public Class Form8
 					BomPathData.Add(DataGridView1.Rows(RowNum).Cells(ColumnNum).Value)
 				Next
 
-				' The hidden last column holds the model path and the one before it the target
-				' text. The names Target and mdlPath read the other way round.
-				Target = CStr(DataGridView1.Rows(RowNum).Cells(DataGridView1.ColumnCount - 1).Value)
+				' The hidden last column holds the model path and the one before it the target text.
+				mdlPath = CStr(DataGridView1.Rows(RowNum).Cells(DataGridView1.ColumnCount - 1).Value)
 
 				' Row 0, the checkbox row, never gets a path cell, so this test skips it along
 				' with any row whose path is empty.
-				If Target = Nothing Then
+				If mdlPath = Nothing Then
 				Else
 					Try
-						mdlPath = CStr(DataGridView1.Rows(RowNum).Cells(DataGridView1.ColumnCount - 2).Value)
+						Target = CStr(DataGridView1.Rows(RowNum).Cells(DataGridView1.ColumnCount - 2).Value)
 
-						Document = swApp.GetOpenDocumentByName(Target)
+						Document = swApp.GetOpenDocumentByName(mdlPath)
 
 						swConfigMgr = Document.ConfigurationManager '追加
 
@@ -502,7 +501,7 @@ Partial Public Class Form8
 
 						' This literal must match the ComboBox1 item and the default written into each
 						' row. Any other text writes to the configuration's property manager.
-						If mdlPath = "ﾕｰｻﾞｰ定義" Then
+						If Target = "ﾕｰｻﾞｰ定義" Then
 							If CheckBox2.Checked = True Then
 								' Stopping at ColumnCount - 3 leaves out the 出力先 and パス columns. Only
 								' table columns become properties, and each is named by its header
@@ -564,7 +563,7 @@ Partial Public Class Form8
 					Catch ex As Exception
 						' A model that is not open or cannot be written is named at the end, and the other
 						' rows go on.
-						Failed &= ControlChars.CrLf & Target
+						Failed &= ControlChars.CrLf & mdlPath
 					End Try
 
 				End If
@@ -661,15 +660,15 @@ Partial Public Class Form8
 
 	Friend Function TF(ByVal CheckBoolean As String) As Boolean
 
-		Dim Loghuyu As Boolean
+		Dim Result As Boolean
 		' Only "true" in any case gives True. Empty or any other text gives False.
 		If String.Equals(CheckBoolean, "True", StringComparison.OrdinalIgnoreCase) Then
-			Loghuyu = True
+			Result = True
 		Else
-			Loghuyu = False
+			Result = False
 		End If
 
-		Return Loghuyu
+		Return Result
 
 	End Function
 
