@@ -80,7 +80,7 @@ Partial Public Class Form8
 		'2重起動チェック
 		Dim Cnt As Integer = 1
 
-		Cnt = Process.ProcessStop("SLDWORKS")
+		Cnt = Process.ProcessCount("SLDWORKS")
 
 		' Only a count of exactly 1 lets the form continue.
 		If (Cnt > 1 Or Cnt <= 0) Then
