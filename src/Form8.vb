@@ -123,22 +123,10 @@ Partial Public Class Form8
 			Exit Sub
 		End If
 
-		'================ ローカル変数 ================================
-		Dim RtStr As Integer
-
 		'----------------------------------------- ｲﾝｽﾄｰﾙ先の取得&読込 --------------------------------------
 
-		RtStr = 0
-
-		RtStr = GetPrivateProfileInt("BOMPropSet", "Left", 50, iniFile)
-		Loc_X = RtStr
-
-		RtStr = 0
-
-		RtStr = GetPrivateProfileInt("BOMPropSet", "Top", 50, iniFile)
-		Loc_Y = RtStr
-
-		RtStr = 0
+		Loc_X = GetPrivateProfileInt("BOMPropSet", "Left", 50, iniFile)
+		Loc_Y = GetPrivateProfileInt("BOMPropSet", "Top", 50, iniFile)
 
 		Dim strChk As New System.Text.StringBuilder(1024)
 		' With the default "true", blank cells are written unless the ini file says otherwise.
@@ -348,59 +336,51 @@ Partial Public Class Form8
 			swBOMTableAnno = TableAnnotation
 			Me.swSelectedBOMTableAnno = swBOMTableAnno
 
-			Dim gridView = New DataGridView()
+			' Row 0 is the column-selection row, tagged "checkbox" in its hidden header cell.
+			' CellClick, ComboBox1 and Button1 all find it by that tag or by index 0.
+			DataGridView1.Rows.Add()
+			DataGridView1.Rows(0).HeaderCell.Value = "checkbox"
 
-			With gridView
-				gridView = DataGridView1
+			Dim checkboxcell As DataGridViewCheckBoxCell
+			Dim i As Integer
 
-				' Row 0 is the column-selection row, tagged "checkbox" in its hidden header cell.
-				' CellClick, ComboBox1 and Button1 all find it by that tag or by index 0.
-				gridView.Rows.Add()
-				gridView.Rows(0).HeaderCell.Value = "checkbox"
+			For i = 0 To TotalNumColumn - 1
+				''----- チェックボックス追加 -----''
+				checkboxcell = New DataGridViewCheckBoxCell()
+				' Every column starts checked.
+				checkboxcell.Value = True
+				DataGridView1(i, 0) = checkboxcell
+				DataGridView1(i, 0).Style.Alignment = DataGridViewContentAlignment.MiddleCenter
+			Next i
 
-				Dim checkboxcell As DataGridViewCheckBoxCell
-				Dim i As Integer
+			DataGridView1(TotalNumColumn, 0).Value = ""
 
-				For i = 0 To TotalNumColumn - 1
-					''----- チェックボックス追加 -----''
-					checkboxcell = New DataGridViewCheckBoxCell()
-					' Every column starts checked.
-					checkboxcell.Value = True
-					gridView(i, 0) = checkboxcell
-					gridView(i, 0).Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-				Next i
+			For FileNum As Long = FRow To LRow
+				' One table row can give several paths. Each path becomes its own grid row
+				' with the same displayed text.
+				Path = swBOMTableAnno.GetModelPathNames(CInt(FileNum), FileName, ConfigName)
 
-				gridView(TotalNumColumn, 0).Value = ""
-
-				For FileNum As Long = FRow To LRow
-					' One table row can give several paths. Each path becomes its own grid row
-					' with the same displayed text.
-					Path = swBOMTableAnno.GetModelPathNames(CInt(FileNum), FileName, ConfigName)
-
-					If Not IsNothing(Path) Then
-						For Each PathName As Object In Path
-							PathNames = CStr(PathName)
-							Dim Row As New DataGridViewRow()
-							Row.CreateCells(DataGridView1)
-							For j = 0 To TotalNumColumn - 1
-								' The value written later is the cell's displayed text, not any
-								' underlying property link.
-								Row.Cells(j).Value = TableAnnotation.DisplayedText(CInt(FileNum), j)
-							Next
-							Row.Cells(TotalNumColumn).Value = "ﾕｰｻﾞｰ定義"
-							Row.Cells(TotalNumColumn + 1).Value = PathNames
-							' Apply reads the table row back from the tag.
-							Row.Tag = FileNum
-							DataGridView1.Rows.AddRange({Row})
+				If Not IsNothing(Path) Then
+					For Each PathName As Object In Path
+						PathNames = CStr(PathName)
+						Dim Row As New DataGridViewRow()
+						Row.CreateCells(DataGridView1)
+						For j = 0 To TotalNumColumn - 1
+							' The value written later is the cell's displayed text, not any
+							' underlying property link.
+							Row.Cells(j).Value = TableAnnotation.DisplayedText(CInt(FileNum), j)
 						Next
-					End If
-				Next
+						Row.Cells(TotalNumColumn).Value = "ﾕｰｻﾞｰ定義"
+						Row.Cells(TotalNumColumn + 1).Value = PathNames
+						' Apply reads the table row back from the tag.
+						Row.Tag = FileNum
+						DataGridView1.Rows.AddRange({Row})
+					Next
+				End If
+			Next
 
-			End With
-
-			Dim DgConclam As Integer = DataGridView1.ColumnCount
 			' Only the path column is hidden. The target column stays visible.
-			DataGridView1.Columns(DgConclam - 1).Visible = False
+			DataGridView1.Columns(DataGridView1.ColumnCount - 1).Visible = False
 
 		Catch ex As Exception
 		End Try
