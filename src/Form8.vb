@@ -424,11 +424,11 @@ Partial Public Class Form8
 			Dim BomPathData As ArrayList
 			Dim InsertSheetDataNum As Integer
 
-			Dim swConfig As Configuration '追加
+			Dim swConfig As Configuration
 			Dim swConfigMgr As ConfigurationManager
 			Dim swCPM As CustomPropertyManager
 			Dim Document As ModelDoc2
-			Dim CPMx As CustomPropertyManager '追加
+			Dim CPMx As CustomPropertyManager
 
 			HeaderText = New ArrayList
 			BomPathData = New ArrayList
@@ -460,7 +460,7 @@ Partial Public Class Form8
 
 						Document = swApp.GetOpenDocumentByName(mdlPath)
 
-						swConfigMgr = Document.ConfigurationManager '追加
+						swConfigMgr = Document.ConfigurationManager
 
 						' First look for the configuration name for this row (table annotaiton row).
 						rowComponents = swSelectedBOMTableAnno.GetComponents(CInt(DataGridView1.Rows(RowNum).Tag))
@@ -476,7 +476,7 @@ Partial Public Class Form8
 							swConfig = swConfigMgr.ActiveConfiguration
 						End If
 
-						swCPM = swConfig.CustomPropertyManager '追加
+						swCPM = swConfig.CustomPropertyManager
 						CPMx = Document.Extension.CustomPropertyManager("")
 
 						' This literal must match the ComboBox1 item and the default written into each

@@ -1,6 +1,6 @@
 Imports SolidWorks.Interop.sldworks
 
-' Job 1: the host loads the add-in, its menu command opens Form8, No closes it, and it unloads.
+' The host loads the add-in, its menu command opens Form8, No closes it, and it unloads.
 Public Class AddinTests
 
 	<Fact>

@@ -1,4 +1,4 @@
-' Jobs 4 to 9: the selection checks, the grid, the column boxes, 出力先, 適用 and 閉じる.
+' The selection checks, the grid, the column boxes, 出力先, 適用 and 閉じる.
 Public Class FormTests
 
 	' What the host prints of the drawing's models when nothing was written.

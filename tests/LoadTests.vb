@@ -1,4 +1,4 @@
-' Jobs 2 and 3: the session check and Setup.ini, as Form8 loads.
+' The session check and Setup.ini, as Form8 loads.
 Public Class LoadTests
 
 	<Theory>
