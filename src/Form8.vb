@@ -182,14 +182,7 @@ Partial Public Class Form8
 				Me.Close()
 				Exit Sub
 			Else
-				MessageBox.Show(
-				   "部品表を選択してからツールを実行して下さい",
-				   "部品表プロパティ登録ツール",
-				   MessageBoxButtons.OK,
-				   MessageBoxIcon.Information,
-				   MessageBoxDefaultButton.Button1,
-				   MessageBoxOptions.DefaultDesktopOnly)
-				Me.Close()
+				AskForBomTable()
 				Exit Sub
 			End If
 
@@ -219,14 +212,7 @@ Partial Public Class Form8
 			Label2.Text = AnnoName
 
 		Catch ex As Exception
-			MessageBox.Show(
-			   "部品表を選択してからツールを実行して下さい",
-			   "部品表プロパティ登録ツール",
-			   MessageBoxButtons.OK,
-			   MessageBoxIcon.Information,
-			   MessageBoxDefaultButton.Button1,
-			   MessageBoxOptions.DefaultDesktopOnly)
-			Me.Close()
+			AskForBomTable()
 			Exit Sub
 		End Try
 
@@ -240,6 +226,18 @@ Partial Public Class Form8
 		Catch ex As Exception
 		End Try
 
+	End Sub
+
+	' Nothing usable is selected: asks for the BOM table and closes the form.
+	Private Sub AskForBomTable()
+		MessageBox.Show(
+		   "部品表を選択してからツールを実行して下さい",
+		   "部品表プロパティ登録ツール",
+		   MessageBoxButtons.OK,
+		   MessageBoxIcon.Information,
+		   MessageBoxDefaultButton.Button1,
+		   MessageBoxOptions.DefaultDesktopOnly)
+		Me.Close()
 	End Sub
 
 	Sub TableAnno(ByVal TableAnnotation As TableAnnotation, ByVal Anno As Annotation)
